@@ -38,14 +38,14 @@ Public Class Main
                 port = args(3)
                 username = args(4)
                 userid = args(5)
-                StartRBXPrivate("-script ""_G.CSConnectUI_Hidden=true; dofile('rbxasset://ServerFiles\\CSConnectUI.lua'); _G.CSConnect(" & LuaNumber(userid) & ",'" & LuaString(serverip) & "'," & LuaNumber(port) & ",'" & LuaString(username) & "');")
+                StartRBXPrivateInternal("-script ""_G.CSConnectUI_Hidden=true; dofile('rbxasset://ServerFiles\\CSConnectUI.lua'); _G.CSConnect(" & LuaNumber(userid) & ",'" & LuaString(serverip) & "'," & LuaNumber(port) & ",'" & LuaString(username) & "');""")
                 CommandSwitch = True
             End If
 
             If args(1) = "-Server" Or args(1) = "rpri:-Server" Then
                 port = args(2)
                 placeid = args(3)
-                StartRBXPrivate("-script ""dofile('rbxasset://ServerFiles\\CSServer.lua'); _G.CSServer(" & LuaNumber(port) & "); game:Load('http://www.roblox.com/asset/?id=" & LuaNumber(placeid) & "');")
+                StartRBXPrivateInternal("-script ""dofile('rbxasset://ServerFiles\\CSServer.lua'); _G.CSServer(" & LuaNumber(port) & "); game:Load('http://www.roblox.com/asset/?id=" & LuaNumber(placeid) & "');""")
                 CommandSwitch = True
             End If
 
@@ -195,7 +195,7 @@ Public Class Main
     End Sub
 
     Private Sub JoinGame(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles JoinButton.Click
-        StartRBXPrivate("-script ""dofile('rbxasset://ServerFiles\\CSConnectUI.lua'); _G.CSConnect(" & LuaNumber(JoinUserIdBox.Text) & ",'" & LuaString(JoinIPBox.Text) & "'," & LuaNumber(MainPortBox.Text) & ",'" & LuaString(JoinUsernameBox.Text) & "','',"& GetLimitString & ");")
+        StartRBXPrivate("-script ""dofile('rbxasset://ServerFiles\\CSConnectUI.lua'); _G.CSConnect(" & LuaNumber(JoinUserIdBox.Text) & ",'" & LuaString(JoinIPBox.Text) & "'," & LuaNumber(MainPortBox.Text) & ",'" & LuaString(JoinUsernameBox.Text) & "','',"& GetLimitString & ");""")
         
     End Sub
 
@@ -204,9 +204,9 @@ Public Class Main
         Dim RunArguments As String = ""
 
         If Filename = "" Or Filename = "Place" Then
-            RunArguments &= "-script ""dofile('rbxasset://ServerFiles\\CSServer.lua'); _G.CSServer(" & MainPortBox.Text & "," & GetLimitString() & "); game:Load('http://www.roblox.com/Asset/?id=" & PlaceIdBox.Text & "');"
+            RunArguments &= "-script ""dofile('rbxasset://ServerFiles\\CSServer.lua'); _G.CSServer(" & MainPortBox.Text & "," & GetLimitString() & "); game:Load('http://www.roblox.com/Asset/?id=" & PlaceIdBox.Text & "');"""
         Else
-            RunArguments &= """" & Filename & """ -script ""dofile('rbxasset://ServerFiles\\CSServer.lua'); _G.CSServer(" & MainPortBox.Text & "," & GetLimitString() & "); "
+            RunArguments &= """" & Filename & """ -script ""dofile('rbxasset://ServerFiles\\CSServer.lua'); _G.CSServer(" & MainPortBox.Text & "," & GetLimitString() & "); """
         End If
 
 
