@@ -1,9 +1,11 @@
 #!/usr/bin/env bash
 # Builds the program, the stand-in client and the tests, and runs the tests under Mono and Xvfb.
-set -e
+set -e -o pipefail
 cd "$(dirname "$0")"
 dotnet build stubs/RobloxApp/RobloxApp.vbproj -v q
 chmod +x stubs/RobloxApp/bin/Debug/net48/RobloxApp.exe
 dotnet build tests/RBXPrivateLauncher.Tests.vbproj -v q
 xvfb-run -a mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe \
-  tests/bin/Debug/net48/RBXPrivateLauncher.Tests.dll -noshadow -parallel none
+  tests/bin/Debug/net48/RBXPrivateLauncher.Tests.dll -noshadow -parallel none 2>&1 | tee tests/bin/xunit.log
+# A test that ends the runner's process leaves no summary: count that as a failure.
+grep -q "Errors: 0, Failed: 0" tests/bin/xunit.log

@@ -72,7 +72,11 @@ Public Class WindowTests
     End Function
 
     Private Shared Sub OnUi(ByVal body As Action)
-        Host.Invoke(body)
+        'Main's constructor installs and exits for an administrator given any argument, as this runner is.
+        Host.Invoke(Sub()
+                        Threading.Thread.CurrentPrincipal = New Security.Principal.GenericPrincipal(New Security.Principal.GenericIdentity("player"), {})
+                        body()
+                    End Sub)
     End Sub
 
     <Fact>
@@ -84,7 +88,7 @@ Public Class WindowTests
             Assert.Equal("127.0.0.1", form.JoinIPBox.Text)
             Assert.Equal("53640", form.MainPortBox.Text)
             Assert.False(form.JoinIPBox.Enabled Or form.MainPortBox.Enabled Or form.ModeBox.Enabled)
-            form.Close()
+            form.Dispose()
              End Sub)
     End Sub
 
@@ -98,7 +102,7 @@ Public Class WindowTests
             Assert.False(form.JoinButton.Visible Or form.JoinIPBox.Visible)
             form.ModeBox.Text = "Connect to a server"
             Assert.True(form.JoinButton.Visible And Not form.StartServerButton.Visible)
-            form.Close()
+            form.Dispose()
              End Sub)
     End Sub
 
@@ -108,13 +112,14 @@ Public Class WindowTests
             Dim form As New Main()
             form.Show()
             form.SettingsBandwidthBox.Text = "250"
+            'Mono's PerformClick leaves CheckOnClick's toggle out: check the box as a click does, then click.
+            form.SettingsBandwidthMenu.Checked = True
+            form.SettingsBandwidthMenu.PerformClick()
+            Assert.Equal(" 250", form.GetLimitString())
             form.SettingsBandwidthMenu.Checked = False
             form.SettingsBandwidthMenu.PerformClick()
-            Assert.True(form.SettingsBandwidthMenu.Checked, "checked")
-            Assert.Equal(" 250", form.GetLimitString())
-            form.SettingsBandwidthMenu.PerformClick()
             Assert.Equal("nil", form.GetLimitString())
-            form.Close()
+            form.Dispose()
              End Sub)
     End Sub
 
@@ -125,10 +130,10 @@ Public Class WindowTests
             dialog.Show()
             dialog.PingButton.PerformClick()
             Assert.Contains(" ms", dialog.PingResultLabel.Text)
-            dialog.PingHostBox.Text = ""
+            dialog.PingHostBox.Text = "no-such-host.invalid"
             dialog.PingButton.PerformClick()
             Assert.StartsWith("Failed", dialog.PingResultLabel.Text)
-            dialog.Close()
+            dialog.Dispose()
              End Sub)
     End Sub
 End Class
