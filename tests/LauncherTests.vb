@@ -8,14 +8,18 @@ Public Class CommandLineTests
     Private ReadOnly Bin As String = AppDomain.CurrentDomain.BaseDirectory
     Private ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "rbxpri-" & Guid.NewGuid().ToString("N"))
 
+    'Under Mono the check reads the name with its backslashes, and Shell starts the file in the folders they name.
+    Public Shared Sub PlaceClient(ByVal work As String)
+        Directory.CreateDirectory(Path.Combine(work, "C:\Users\player\AppData\Local\Roblox"))
+        Dim client As String = Path.Combine(work, "C:\Users\player\AppData\Local\Roblox\RBXPri\RobloxApp.exe")
+        Directory.CreateDirectory(Path.Combine(work, "C:/Users/player/AppData/Local/Roblox/RBXPri"))
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/RobloxApp/bin/Debug/net48/RobloxApp.exe"), client)
+        File.Copy(client, Path.Combine(work, client.Replace("\", "/")))
+    End Sub
+
     Private Function Run(ByVal withClient As Boolean, ByVal ParamArray args() As String) As String
-        Directory.CreateDirectory(Path.Combine(Work, "C:\Users\player\AppData\Local\Roblox"))
-        Dim client As String = Path.Combine(Work, "C:\Users\player\AppData\Local\Roblox\RBXPri\RobloxApp.exe")
-        Directory.CreateDirectory(Path.Combine(Work, "C:/Users/player/AppData/Local/Roblox/RBXPri"))
-        If withClient Then
-            File.Copy(Path.Combine(Bin, "../../../../stubs/RobloxApp/bin/Debug/net48/RobloxApp.exe"), client)
-            File.Copy(client, Path.Combine(Work, client.Replace("\", "/")))
-        End If
+        Directory.CreateDirectory(Work)
+        If withClient Then PlaceClient(Work)
         Dim info As New ProcessStartInfo("mono", """" & Path.Combine(Bin, "RBXPrivateLauncher.exe") & """ " & String.Join(" ", args))
         info.UseShellExecute = False
         info.WorkingDirectory = Work
@@ -54,6 +58,9 @@ End Class
 'Drives the window in this process, as the program shows it.
 Public Class WindowTests
 
+    'Starts from the window reach the stand-in client placed in this folder, the working one.
+    Private Shared ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "rbxpri-" & Guid.NewGuid().ToString("N"))
+
     'Mono's Windows Forms keep to one thread: every window test runs on this one, in its message loop.
     Private Shared ReadOnly Host As Form = StartHost()
 
@@ -67,14 +74,46 @@ Public Class WindowTests
         uiThread.IsBackground = True
         uiThread.SetApartmentState(Threading.ApartmentState.STA)
         uiThread.Start()
+        CommandLineTests.PlaceClient(Work)
         ready.WaitOne()
         Return host
+    End Function
+
+    'Runs a start on the window's thread and returns the command line the stand-in client recorded for it.
+    Private Shared Function ClientRun(ByVal start As Action) As String
+        Dim log As String = Path.Combine(Work, "RobloxApp.log")
+        Dim lines As Integer = If(File.Exists(log), File.ReadAllLines(log).Length, 0)
+        OnUi(start)
+        For wait As Integer = 1 To 100
+            If File.Exists(log) AndAlso File.ReadAllLines(log).Length > lines Then Return File.ReadAllLines(log).Last()
+            Threading.Thread.Sleep(100)
+        Next
+        Return ""
+    End Function
+
+    'Answers the next modal dialog, as a user would, once it is open.
+    Private Shared Sub Answer(ByVal reply As Action(Of Form))
+        Dim timer As New Timer With {.Interval = 300}
+        AddHandler timer.Tick, Sub()
+                                   Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
+                                   If dialog Is Nothing Then Return
+                                   timer.Dispose()
+                                   reply(dialog)
+                               End Sub
+        timer.Start()
+    End Sub
+
+    Private Shared Function Controls(Of T As Control)(ByVal parent As Control) As IEnumerable(Of T)
+        Return parent.Controls.OfType(Of T)().Concat(parent.Controls.Cast(Of Control)().SelectMany(Function(c) Controls(Of T)(c)))
     End Function
 
     Private Shared Sub OnUi(ByVal body As Action)
         'Main's constructor installs and exits for an administrator given any argument, as this runner is.
         Host.Invoke(Sub()
                         Threading.Thread.CurrentPrincipal = New Security.Principal.GenericPrincipal(New Security.Principal.GenericIdentity("player"), {})
+                        Directory.CreateDirectory(Work)
+                        Environment.CurrentDirectory = Work
+                        Environment.SetEnvironmentVariable("USERNAME", "player")
                         body()
                     End Sub)
     End Sub
@@ -107,14 +146,24 @@ Public Class WindowTests
     End Sub
 
     <Fact>
-    Public Sub LimitStringFollowsSetting()
+    Public Sub SettingsAreKeptAcrossRestartAndSetTheLimit()
         OnUi(Sub()
             Dim form As New Main()
             form.Show()
             form.SettingsBandwidthBox.Text = "250"
+            form.SettingsUsernameBox.Text = "Bob"
+            form.SettingsUserIdBox.Text = "7"
             'Mono's PerformClick leaves CheckOnClick's toggle out: check the box as a click does, then click.
             form.SettingsBandwidthMenu.Checked = True
             form.SettingsBandwidthMenu.PerformClick()
+            form.Dispose()
+            'What the application framework does when the program exits, then what its next start reads.
+            Global.RBXPrivateLauncher.My.MySettings.Default.Save()
+            Global.RBXPrivateLauncher.My.MySettings.Default.Reload()
+            form = New Main()
+            form.Show()
+            Assert.Equal({"Bob", "7", "250", "Bob", "7"}, {form.JoinUsernameBox.Text, form.JoinUserIdBox.Text, form.SettingsBandwidthBox.Text, form.SettingsUsernameBox.Text, form.SettingsUserIdBox.Text})
+            Assert.True(form.SettingsBandwidthMenu.Checked)
             Assert.Equal(" 250", form.GetLimitString())
             form.SettingsBandwidthMenu.Checked = False
             form.SettingsBandwidthMenu.PerformClick()
@@ -134,6 +183,86 @@ Public Class WindowTests
             dialog.PingButton.PerformClick()
             Assert.StartsWith("Failed", dialog.PingResultLabel.Text)
             dialog.Dispose()
+             End Sub)
+    End Sub
+    <Fact>
+    Public Sub JoinButtonStartsClient()
+        Dim form As New Main()
+        Dim log As String = ClientRun(Sub()
+                                          form.Show()
+                                          form.JoinIPBox.Text = "127.0.0.1"
+                                          form.MainPortBox.Text = "53640"
+                                          form.JoinUsernameBox.Text = "Bob"
+                                          form.JoinUserIdBox.Text = "7"
+                                          form.JoinButton.PerformClick()
+                                      End Sub)
+        OnUi(Sub() form.Dispose())
+        Assert.Contains("_G.CSConnect(7,'127.0.0.1',53640,'Bob','',nil);", log)
+    End Sub
+
+    <Fact>
+    Public Sub StartButtonHostsPlaceIdOrChosenFile()
+        Dim place As String = Path.Combine(Work, "my place.rbxl")
+        File.WriteAllText(place, "")
+        Dim form As Main = Nothing
+        Dim log As String = ClientRun(Sub()
+                                          form = New Main()
+                                          form.Show()
+                                          form.ModeBox.Text = "Start a server"
+                                          form.MainPortBox.Text = "53640"
+                                          form.PlaceIdBox.Text = "1818"
+                                          form.StartServerButton.PerformClick()
+                                      End Sub)
+        Assert.Contains("_G.CSServer(53640,nil); game:Load('http://www.roblox.com/Asset/?id=1818');", log)
+        log = ClientRun(Sub()
+                            Answer(Sub(dialog)
+                                       Controls(Of ComboBox)(dialog).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = place
+                                       Controls(Of Button)(dialog).First(Function(b) b.Text = "Open").PerformClick()
+                                   End Sub)
+                            form.OpenFileDialogButton.PerformClick()
+                            form.StartServerButton.PerformClick()
+                        End Sub)
+        Assert.Contains("""" & place & """ -script ""dofile('rbxasset://ServerFiles\\CSServer.lua'); _G.CSServer(53640,nil); """, log)
+        log = ClientRun(Sub()
+                            form.PlaceClearButton.PerformClick()
+                            form.StartServerButton.PerformClick()
+                        End Sub)
+        OnUi(Sub() form.Dispose())
+        Assert.Contains("game:Load('http://www.roblox.com/Asset/?id=1818');", log)
+    End Sub
+
+    <Fact>
+    Public Sub CJoinButtonAsksForKey()
+        OnUi(Sub()
+            Dim form As New Main()
+            form.Show()
+            Answer(Sub(dialog) Controls(Of Button)(dialog).First(Function(b) b.DialogResult = DialogResult.OK).PerformClick())
+            form.CJoinButton.PerformClick()
+            Assert.True(form.JoinIPBox.Enabled And form.MainPortBox.Enabled)
+            Answer(Sub(dialog)
+                       Controls(Of TextBox)(dialog).First().Text = "3639413C43323B41384B3C46413843"
+                       Controls(Of Button)(dialog).First(Function(b) b.DialogResult = DialogResult.OK).PerformClick()
+                   End Sub)
+            form.CJoinButton.PerformClick()
+            Assert.Equal("127.0.0.1", form.JoinIPBox.Text)
+            Assert.False(form.JoinIPBox.Enabled Or form.MainPortBox.Enabled)
+            form.Dispose()
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MissingClientShowsMessage()
+        OnUi(Sub()
+            Dim form As New Main()
+            Dim title As String = ""
+            Environment.SetEnvironmentVariable("USERNAME", "nobody")
+            Answer(Sub(dialog)
+                       title = dialog.Text
+                       dialog.Close()
+                   End Sub)
+            Assert.False(form.StartRBXPrivateInternal(""))
+            Assert.Equal("RBXPri", title)
+            form.Dispose()
              End Sub)
     End Sub
 End Class
