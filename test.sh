@@ -5,7 +5,8 @@ cd "$(dirname "$0")"
 dotnet build stubs/RobloxApp/RobloxApp.vbproj -v q
 chmod +x stubs/RobloxApp/bin/Debug/net48/RobloxApp.exe
 dotnet build tests/RBXPrivateLauncher.Tests.vbproj -v q
-# The window tests keep their settings in a home of their own.
+# The window tests keep their settings in a home of their own, new each run.
+rm -rf tests/bin/home
 HOME="$PWD/tests/bin/home" xvfb-run -a mono "$HOME"/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe \
   tests/bin/Debug/net48/RBXPrivateLauncher.Tests.dll -noshadow -parallel none 2>&1 | tee tests/bin/xunit.log
 # A test that ends the runner's process leaves no summary: count that as a failure.

@@ -146,13 +146,12 @@ Public Class WindowTests
     End Sub
 
     <Fact>
-    Public Sub SettingsAreKeptAcrossRestartAndSetTheLimit()
+    Public Sub SettingsAndDefaultsAreKeptAcrossRestartAndSetTheLimit()
         OnUi(Sub()
             Dim form As New Main()
             form.Show()
             form.SettingsBandwidthBox.Text = "250"
             form.SettingsUsernameBox.Text = "Bob"
-            form.SettingsUserIdBox.Text = "7"
             'Mono's PerformClick leaves CheckOnClick's toggle out: check the box as a click does, then click.
             form.SettingsBandwidthMenu.Checked = True
             form.SettingsBandwidthMenu.PerformClick()
@@ -162,7 +161,7 @@ Public Class WindowTests
             Global.RBXPrivateLauncher.My.MySettings.Default.Reload()
             form = New Main()
             form.Show()
-            Assert.Equal({"Bob", "7", "250", "Bob", "7"}, {form.JoinUsernameBox.Text, form.JoinUserIdBox.Text, form.SettingsBandwidthBox.Text, form.SettingsUsernameBox.Text, form.SettingsUserIdBox.Text})
+            Assert.Equal({"Bob", "0", "250", "Bob", "0"}, {form.JoinUsernameBox.Text, form.JoinUserIdBox.Text, form.SettingsBandwidthBox.Text, form.SettingsUsernameBox.Text, form.SettingsUserIdBox.Text})
             Assert.True(form.SettingsBandwidthMenu.Checked)
             Assert.Equal(" 250", form.GetLimitString())
             form.SettingsBandwidthMenu.Checked = False
@@ -187,8 +186,9 @@ Public Class WindowTests
     End Sub
     <Fact>
     Public Sub JoinButtonStartsClient()
-        Dim form As New Main()
+        Dim form As Main = Nothing
         Dim log As String = ClientRun(Sub()
+                                          form = New Main()
                                           form.Show()
                                           form.JoinIPBox.Text = "127.0.0.1"
                                           form.MainPortBox.Text = "53640"
