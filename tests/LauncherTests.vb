@@ -7,13 +7,15 @@ Imports RBXPrivateLauncher
 Public Class CommandLineTests
     Private ReadOnly Bin As String = AppDomain.CurrentDomain.BaseDirectory
     Private ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "rbxpri-" & Guid.NewGuid().ToString("N"))
+    Private Shared ReadOnly Stub As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/RobloxApp/bin/Debug/net48/RobloxApp.exe")
+    Private Log As String = Path.Combine(Work, "RobloxApp.log")
 
     'Under Mono the check reads the name with its backslashes, and Shell starts the file in the folders they name.
     Public Shared Sub PlaceClient(ByVal work As String)
         Directory.CreateDirectory(Path.Combine(work, "C:\Users\player\AppData\Local\Roblox"))
         Dim client As String = Path.Combine(work, "C:\Users\player\AppData\Local\Roblox\RBXPri\RobloxApp.exe")
         Directory.CreateDirectory(Path.Combine(work, "C:/Users/player/AppData/Local/Roblox/RBXPri"))
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/RobloxApp/bin/Debug/net48/RobloxApp.exe"), client)
+        File.Copy(Stub, client)
         File.Copy(client, Path.Combine(work, client.Replace("\", "/")))
     End Sub
 
@@ -28,11 +30,32 @@ Public Class CommandLineTests
         info.EnvironmentVariables("MONO_REGISTRY_PATH") = Path.Combine(Work, "registry")
         
         Dim program As Process = Process.Start(info)
-        If Not program.WaitForExit(20000) Then program.Kill()
+        For wait As Integer = 1 To 200
+            If program.HasExited OrElse File.Exists(Log) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
         Threading.Thread.Sleep(1500)
-        Dim log As String = Path.Combine(Work, "RobloxApp.log")
-        Return If(File.Exists(log), File.ReadAllText(log), "")
+        If Not program.HasExited Then program.Kill()
+        Return If(File.Exists(Log), File.ReadAllText(Log), "")
     End Function
+
+    <Fact>
+    Public Sub MissingClientRunsExtractorBesideProgram()
+        'StartupPath & "\RBXPrivateExtract.exe": Shell checks the file in the program's folder and starts the one
+        'named with the backslash in the folder above, where the stand-in then records.
+        Dim extractor As String = Path.Combine(Bin, "RBXPrivateExtract.exe")
+        Dim named As String = Bin.TrimEnd("/"c) & "\RBXPrivateExtract.exe"
+        Log = Path.Combine(Bin, "../RobloxApp.log")
+        File.Copy(Stub, extractor, True)
+        File.Copy(Stub, named, True)
+        Try
+            Assert.Contains(named, Run(False, "-Join", "127.0.0.1", "53640", "Bob", "7"))
+        Finally
+            File.Delete(extractor)
+            File.Delete(named)
+            File.Delete(Log)
+        End Try
+    End Sub
 
     <Fact>
     Public Sub JoinStartsClientWithConnectScript()
