@@ -204,6 +204,9 @@ Public Class WindowTests
             dialog.PingHostBox.Text = "no-such-host.invalid"
             dialog.PingButton.PerformClick()
             Assert.StartsWith("Failed", dialog.PingResultLabel.Text)
+            dialog.PingHostBox.Text = ""
+            dialog.PingButton.PerformClick()
+            Assert.Equal("Failed: No address given.", dialog.PingResultLabel.Text)
             dialog.Dispose()
              End Sub)
     End Sub
