@@ -64,9 +64,15 @@ Public Class CommandLineTests
     End Sub
 
     <Fact>
-    Public Sub EncodedUrlServerStartsItselfAgainAndHosts()
-        Dim log As String = Run(True, "rpri:-Server%2053640%201818")
+    Public Sub UrlServerStartsClientWithServerScript()
+        Dim log As String = Run(True, "rpri:-Server", "53640", "1818")
         Assert.Contains("_G.CSServer(53640); game:Load('http://www.roblox.com/asset/?id=1818');", log)
+    End Sub
+
+    <Fact>
+    Public Sub EncodedUrlStartsItselfAgainWithSpaces()
+        Dim log As String = Run(True, "rpri:-Join%20127.0.0.1%2053640%20Bob%207")
+        Assert.Contains("_G.CSConnect(7,'127.0.0.1',53640,'Bob');", log)
     End Sub
 
     <Fact>
