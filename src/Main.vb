@@ -49,7 +49,7 @@ Public Class Main
                 CommandSwitch = True
             End If
 
-            If args(1) = "-Install" Or args(1) = "rpri:-Install" Or IsAdmin Then
+            If args(1) = "-Install" Or args(1) = "rpri:-Install" Then
                 RBXPrivateInstallRegistry()
                 CommandSwitch = True
             End If
@@ -92,8 +92,8 @@ Public Class Main
             Return RBXPrivateShortcutA & "\RBXPri\RobloxApp.exe"
         End If
 
-        If RBXPrivateInfoB.Exists AndAlso New FileInfo(RBXPrivateShortcutA & "\RBXPri\RobloxApp.exe").Exists Then
-            Return RBXPrivateShortcutA & "\RBXPri\RobloxApp.exe"
+        If RBXPrivateInfoB.Exists AndAlso New FileInfo(RBXPrivateShortcutB & "\RBXPri\RobloxApp.exe").Exists Then
+            Return RBXPrivateShortcutB & "\RBXPri\RobloxApp.exe"
         End If
 
         If File.Exists(Application.StartupPath & "\RBXPrivateExtract.exe") Then
@@ -127,6 +127,8 @@ Public Class Main
         Dim AckByte As Boolean = False
         Dim Key As Double = 4
         Dim Modulo As Double = 21
+        DecodedIP = ""
+        DecodedPort = ""
         For i = 0 To JoinString.Length() Step 2
             Try
                 Key += Math.Ceiling((i + 1) / 2)

@@ -11,10 +11,10 @@ Public Class CommandLineTests
     Private Log As String = Path.Combine(Work, "RobloxApp.log")
 
     'Under Mono the check reads the name with its backslashes, and Shell starts the file in the folders they name.
-    Public Shared Sub PlaceClient(ByVal work As String)
-        Directory.CreateDirectory(Path.Combine(work, "C:\Users\player\AppData\Local\Roblox"))
-        Dim client As String = Path.Combine(work, "C:\Users\player\AppData\Local\Roblox\RBXPri\RobloxApp.exe")
-        Directory.CreateDirectory(Path.Combine(work, "C:/Users/player/AppData/Local/Roblox/RBXPri"))
+    Public Shared Sub PlaceClient(ByVal work As String, Optional ByVal folder As String = "C:\Users\player\AppData\Local\Roblox")
+        Directory.CreateDirectory(Path.Combine(work, folder))
+        Dim client As String = Path.Combine(work, folder & "\RBXPri\RobloxApp.exe")
+        Directory.CreateDirectory(Path.Combine(work, folder.Replace("\", "/") & "/RBXPri"))
         File.Copy(Stub, client)
         File.Copy(client, Path.Combine(work, client.Replace("\", "/")))
     End Sub
@@ -61,6 +61,12 @@ Public Class CommandLineTests
     Public Sub JoinStartsClientWithConnectScript()
         Dim log As String = Run(True, "-Join", "127.0.0.1", "53640", "Bob", "7")
         Assert.Contains("_G.CSConnect(7,'127.0.0.1',53640,'Bob');", log)
+    End Sub
+
+    <Fact>
+    Public Sub JoinFindsClientInLegacyProfileFolder()
+        PlaceClient(Work, "C:\Documents and Settings\player\Local Settings\Application Data")
+        Assert.Contains("_G.CSConnect(7,'127.0.0.1',53640,'Bob');", Run(False, "-Join", "127.0.0.1", "53640", "Bob", "7"))
     End Sub
 
     <Fact>
@@ -137,7 +143,7 @@ Public Class WindowTests
     End Function
 
     Private Shared Sub OnUi(ByVal body As Action)
-        'Main's constructor installs and exits for an administrator given any argument, as this runner is.
+        'Main's constructor installs the protocol for an administrator, as Mono may count this runner: run as a plain user.
         Host.Invoke(Sub()
                         Threading.Thread.CurrentPrincipal = New Security.Principal.GenericPrincipal(New Security.Principal.GenericIdentity("player"), {})
                         Directory.CreateDirectory(Work)
@@ -271,13 +277,27 @@ Public Class WindowTests
             Answer(Sub(dialog) Controls(Of Button)(dialog).First(Function(b) b.DialogResult = DialogResult.OK).PerformClick())
             form.CJoinButton.PerformClick()
             Assert.True(form.JoinIPBox.Enabled And form.MainPortBox.Enabled)
-            Answer(Sub(dialog)
-                       Controls(Of TextBox)(dialog).First().Text = "3639413C43323B41384B3C46413843"
-                       Controls(Of Button)(dialog).First(Function(b) b.DialogResult = DialogResult.OK).PerformClick()
-                   End Sub)
-            form.CJoinButton.PerformClick()
-            Assert.Equal("127.0.0.1", form.JoinIPBox.Text)
+            'A second key replaces the first.
+            For Each time As Integer In {1, 2}
+                Answer(Sub(dialog)
+                           Controls(Of TextBox)(dialog).First().Text = "3639413C43323B41384B3C46413843"
+                           Controls(Of Button)(dialog).First(Function(b) b.DialogResult = DialogResult.OK).PerformClick()
+                       End Sub)
+                form.CJoinButton.PerformClick()
+            Next
+            Assert.Equal({"127.0.0.1", "53640"}, {form.JoinIPBox.Text, form.MainPortBox.Text})
             Assert.False(form.JoinIPBox.Enabled Or form.MainPortBox.Enabled)
+            form.Dispose()
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AdministratorGetsProtocolAndWindow()
+        OnUi(Sub()
+            'The runner's own arguments reach Main: were an administrator given any sent away, this process would end here.
+            Threading.Thread.CurrentPrincipal = New Security.Principal.GenericPrincipal(New Security.Principal.GenericIdentity("admin"), {"Administrator"})
+            Dim form As New Main()
+            Assert.NotNull(Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("rpri\shell\open\command"))
             form.Dispose()
              End Sub)
     End Sub
