@@ -260,7 +260,7 @@ Public Class Main
         elevatedStartInfo.FileName = Application.ExecutablePath
         elevatedStartInfo.Verb = "runas"
         Try
-            Dim proc = Process.Start(elevatedStartInfo)
+            Process.Start(elevatedStartInfo)
         Catch e As Exception
             Return 0
         End Try
