@@ -124,7 +124,7 @@ Public Class Main
     End Function
 
     Public Function ParseKey(ByVal JoinString As String) As Integer
-        Dim AckByte As Boolean = False
+        Dim ReadingPort As Boolean = False
         Dim Key As Double = 4
         Dim Modulo As Double = 21
         DecodedIP = ""
@@ -135,12 +135,12 @@ Public Class Main
                 Dim KeyCalculated As Double = (Key Mod Modulo)
                 Dim CharCalculated As String = Chr(CInt("&H" & JoinString.Substring(i, 2)) - KeyCalculated)
                 If CharCalculated = ":" Then
-                    AckByte = True
+                    ReadingPort = True
                 End If
-                If (AckByte = False) And (Not CharCalculated = ":") Then
+                If (ReadingPort = False) And (Not CharCalculated = ":") Then
                     DecodedIP += CharCalculated
                 End If
-                If (AckByte = True) And (Not CharCalculated = ":") Then
+                If (ReadingPort = True) And (Not CharCalculated = ":") Then
                     DecodedPort += CharCalculated
                 End If
             Catch ex As Exception
